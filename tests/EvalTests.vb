@@ -1,5 +1,3 @@
-Imports Xunit
-
 Public Class EvalTests
     <Theory>
     <InlineData("2*(1-4)", -6)>
