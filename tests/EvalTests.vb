@@ -6,6 +6,8 @@ Public Class EvalTests
     <InlineData("2^3^2", 64)>
     <InlineData("1.5*2", 3)>
     <InlineData("5/0", Double.PositiveInfinity)>
+    <InlineData("1/(1/0)", 0)>
+    <InlineData("(0.0000001)*2", 0.0000002)>
     Public Sub EvaluatesOneFormula(formula As String, expected As Double)
         Assert.Equal(expected, New Eval.Eval().a(formula))
     End Sub

@@ -8,6 +8,7 @@ Public Class Eval
             Dim par As Integer = 0
             Dim parn As String = ""
             Dim parmemo As String = ""
+            Dim parv As New List(Of Double) '括弧の値
             For i As Integer = 0 To s.Length - 1 '式を括弧分割
                 Select Case s(i)
                     Case "(" '左括弧
@@ -27,10 +28,11 @@ Public Class Eval
                             parmemo = parmemo + ")"
                         Else
                             par = par - 1
-                            ' A group at depth one is evaluated recursively and its value is
-                            ' spliced back in as text. For example "2*(1-4)" becomes "2*-3", where
-                            ' the "-" is then read as a sign.
-                            parn = parn + CStr(a(parmemo))
+                            ' A group at depth one is evaluated recursively; its value is kept in
+                            ' parv and a mark takes its place in the text, read back as that number.
+                            ' For example "2*(1-4)" reads as "2*-3", where the "-" is a sign.
+                            parn = parn + ChrW(0)
+                            parv.Add(a(parmemo))
                             parmemo = ""
                         End If
                     Case Else
@@ -79,6 +81,10 @@ Public Class Eval
                             mgs = mgs + 1
                             memo = ""
                         End If
+                    Case ChrW(0) '括弧の値
+                        mgbl = False
+                        memo = memo + CStr(parv(0))
+                        parv.RemoveAt(0)
                     Case "0" To "9", "." '数字
                         mgbl = False
                         memo = memo + CStr(s(i))
