@@ -8,7 +8,7 @@ Public Class Eval
             Dim par As Integer = 0
             Dim parn As String = ""
             Dim parmemo As String = ""
-            Dim parv As New List(Of Double) '括弧の値
+            Dim parv As New Queue(Of Double) '括弧の値
             For i As Integer = 0 To s.Length - 1 '式を括弧分割
                 Select Case s(i)
                     Case "(" '左括弧
@@ -32,7 +32,7 @@ Public Class Eval
                             ' parv and a mark takes its place in the text, read back as that number.
                             ' For example "2*(1-4)" reads as "2*-3", where the "-" is a sign.
                             parn = parn + ChrW(0)
-                            parv.Add(a(parmemo))
+                            parv.Enqueue(a(parmemo))
                             parmemo = ""
                         End If
                     Case Else
@@ -83,8 +83,7 @@ Public Class Eval
                         End If
                     Case ChrW(0) '括弧の値
                         mgbl = False
-                        memo = memo + CStr(parv(0))
-                        parv.RemoveAt(0)
+                        memo = memo + CStr(parv.Dequeue())
                     Case "0" To "9", "." '数字
                         mgbl = False
                         memo = memo + CStr(s(i))
