@@ -1,5 +1,5 @@
 Public Class Eval
-    Public Function a(ByVal s As String) As Double
+    Public Function Evaluate(ByVal s As String) As Double
 
         Try
             Dim opr() As Char '符号メモ用
@@ -32,7 +32,7 @@ Public Class Eval
                             ' parv and a mark takes its place in the text, read back as that number.
                             ' For example "2*(1-4)" reads as "2*-3", where the "-" is a sign.
                             parn = parn + ChrW(0)
-                            parv.Enqueue(a(parmemo))
+                            parv.Enqueue(Evaluate(parmemo))
                             parmemo = ""
                         End If
                     Case Else
@@ -181,7 +181,7 @@ Public Class Eval
     ''' If any expression fails, the whole batch throws and no results come back. An empty input
     ''' array returns the single element 0.
     ''' </summary>
-    Public Function a(ByVal s() As String) As Double()
+    Public Function Evaluate(ByVal s() As String) As Double()
         '複数式を解く
 
         Dim num(0) As Double
@@ -189,7 +189,7 @@ Public Class Eval
 
         For i As Integer = 0 To s.Length - 1
             ReDim Preserve num(i)
-            num(i) = a(s(i))
+            num(i) = Evaluate(s(i))
         Next
 
         Return num

@@ -9,7 +9,7 @@ Public Class EvalTests
     <InlineData("1/(1/0)", 0)>
     <InlineData("(0.0000001)*2", 0.0000002)>
     Public Sub EvaluatesOneFormula(formula As String, expected As Double)
-        Assert.Equal(expected, New Eval.Eval().a(formula))
+        Assert.Equal(expected, New Eval.Eval().Evaluate(formula))
     End Sub
 
     <Theory>
@@ -20,15 +20,15 @@ Public Class EvalTests
     <InlineData("2**3")>
     <InlineData("2a")>
     Public Sub BadFormulaThrowsMessageZero(formula As String)
-        Dim ex = Assert.Throws(Of Exception)(Function() New Eval.Eval().a(formula))
+        Dim ex = Assert.Throws(Of Exception)(Function() New Eval.Eval().Evaluate(formula))
         Assert.Equal("0:不明なエラー", ex.Message)
     End Sub
 
     <Fact>
     Public Sub EvaluatesBatch()
         Dim e As New Eval.Eval()
-        Assert.Equal(New Double() {3, 9}, e.a(New String() {"1+2", "3^2"}))
-        Assert.Throws(Of Exception)(Function() e.a(New String() {"1+2", "2+"}))
-        Assert.Equal(New Double() {0}, e.a(New String() {}))
+        Assert.Equal(New Double() {3, 9}, e.Evaluate(New String() {"1+2", "3^2"}))
+        Assert.Throws(Of Exception)(Function() e.Evaluate(New String() {"1+2", "2+"}))
+        Assert.Equal(New Double() {0}, e.Evaluate(New String() {}))
     End Sub
 End Class

@@ -29,7 +29,7 @@ Public Class Form1
                 s(i) = TextBox1.Text.Replace("x", "(" & CStr((i - cx) / scale) & ")")
             Next
             Try
-                Dim y() As Double = New Eval.Eval().a(s)
+                Dim y() As Double = New Eval.Eval().Evaluate(s)
                 Using p As New Pen(gc.Graph) 'グラフ
                     For i As Integer = 0 To w - 2
                         '無限大・NaNの点は飛ばす
