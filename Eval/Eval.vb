@@ -37,9 +37,9 @@ Public Class Eval
                         End If
                     Case Else
                         If par >= 1 Then
-                            parmemo = parmemo + CStr(s(i))
+                            parmemo = parmemo + s(i)
                         Else
-                            parn = parn + CStr(s(i))
+                            parn = parn + s(i)
                         End If
                 End Select
             Next
@@ -57,7 +57,7 @@ Public Class Eval
                 Select Case s(i)
                     Case "*", "/", "+", "^" '四則
                         If mgbl = True Then
-                            Throw New Exception("4:符号｢" & CStr(s(i - 1)) & CStr(s(i)) & "｣は連続できません。")
+                            Throw New Exception("4:符号｢" & s(i - 1) & s(i) & "｣は連続できません。")
                         End If
                         mgbl = True
                         ReDim Preserve opr(mgs)
@@ -86,16 +86,16 @@ Public Class Eval
                         memo = memo + CStr(parv.Dequeue())
                     Case "0" To "9", "." '数字
                         mgbl = False
-                        memo = memo + CStr(s(i))
+                        memo = memo + s(i)
                     Case Else '不明な文字
-                        Throw New Exception("3:無効な文字" & Chr(34) & CStr(s(i)) & Chr(34) & "が含まれています。")
+                        Throw New Exception("3:無効な文字" & Chr(34) & s(i) & Chr(34) & "が含まれています。")
                 End Select
 
             Next
 
             ' An empty expression also arrives here with opr unset, so it ends as error 0.
             If memo = "" Then
-                Throw New Exception("5:符号｢" & CStr(opr(mgs - 1)) & "｣で終わることはできません。")
+                Throw New Exception("5:符号｢" & opr(mgs - 1) & "｣で終わることはできません。")
             End If
 
             ReDim Preserve num(mgs)
@@ -113,7 +113,7 @@ Public Class Eval
                     End If
                     ' After a merge si stays put, so the merged value combines with the next
                     ' operator. num always holds one more element than opr.
-                    If CStr(opr(si)) = "^" Then
+                    If opr(si) = "^" Then
                         num(si) = num(si) ^ num(si + 1)
                         num = ArrayRemove(num, si + 1)
                         opr = ArrayRemove(opr, si)
@@ -131,11 +131,11 @@ Public Class Eval
                     If opr.Length <= si Then
                         Exit Do
                     End If
-                    If CStr(opr(si)) = "*" Then
+                    If opr(si) = "*" Then
                         num(si) = num(si) * num(si + 1)
                         num = ArrayRemove(num, si + 1)
                         opr = ArrayRemove(opr, si)
-                    ElseIf CStr(opr(si)) = "/" Then
+                    ElseIf opr(si) = "/" Then
                         ' This is Double division, so "5/0" gives Infinity rather than an error.
                         num(si) = num(si) / num(si + 1)
                         num = ArrayRemove(num, si + 1)
@@ -154,11 +154,11 @@ Public Class Eval
                     If opr.Length <= si Then
                         Exit Do
                     End If
-                    If CStr(opr(si)) = "+" Then
+                    If opr(si) = "+" Then
                         num(si) = num(si) + num(si + 1)
                         num = ArrayRemove(num, si + 1)
                         opr = ArrayRemove(opr, si)
-                    ElseIf CStr(opr(si)) = "-" Then
+                    ElseIf opr(si) = "-" Then
                         num(si) = num(si) - num(si + 1)
                         num = ArrayRemove(num, si + 1)
                         opr = ArrayRemove(opr, si)

@@ -26,7 +26,7 @@ Public Class Form1
             '列ごとにxを数値に置き換えた式
             Dim s(w - 1) As String
             For i As Integer = 0 To w - 1
-                s(i) = TextBox1.Text.Replace("x", "(" & CStr((i - cx) / scale) & ")")
+                s(i) = TextBox1.Text.Replace("x", "(" & (i - cx) / scale & ")")
             Next
             Try
                 Dim y() As Double = New Eval.Eval().Evaluate(s)
