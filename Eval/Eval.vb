@@ -31,7 +31,7 @@ Public Class Eval
                             ' A group at depth one is evaluated recursively; its value is kept in
                             ' parv and a mark takes its place in the text, read back as that number.
                             ' For example "2*(1-4)" reads as "2*-3", where the "-" is a sign.
-                            parn = parn + ChrW(0)
+                            parn = parn + ControlChars.NullChar
                             parv.Enqueue(Evaluate(parmemo))
                             parmemo = ""
                         End If
@@ -81,14 +81,14 @@ Public Class Eval
                             mgs = mgs + 1
                             memo = ""
                         End If
-                    Case ChrW(0) '括弧の値
+                    Case ControlChars.NullChar '括弧の値
                         mgbl = False
                         memo = memo + CStr(parv.Dequeue())
                     Case "0" To "9", "." '数字
                         mgbl = False
                         memo = memo + s(i)
                     Case Else '不明な文字
-                        Throw New Exception("3:無効な文字" & Chr(34) & s(i) & Chr(34) & "が含まれています。")
+                        Throw New Exception("3:無効な文字" & ControlChars.Quote & s(i) & ControlChars.Quote & "が含まれています。")
                 End Select
 
             Next
